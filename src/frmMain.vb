@@ -52,6 +52,79 @@ Public Class frmMain
         (ByVal hwnd As Integer) As Integer
 #End Region
 
+#Region "最前面IE(WEBページ)取得処理"
+    Dim FrontIeDocWnP As Integer = 0            '最前面IEのウィンドウハンドル(0:IEなし)
+    Dim FrontIeDocUrl As String = ""            '最前面IEのURL
+    Dim FrontIeDocTtl As String = ""            '最前面IEのタイトル
+    Dim FrontIeDocBod As String = ""            'WebBody部分のテキスト
+
+    '-----------------------------------------------------------------------------------------------
+    '最前面IEオブジェクト取得処理
+    '   Shell.Applicationのウィンドウを後ろ(最前面)から調べ、HTML文書のないウィンドウとn個の
+    '   WEBページを飛ばしたIEのハンドル,URL,タイトル,テキストを取得(なければハンドルは0)
+    '   Call   ：n - 飛ばすWEBページ数
+    '   Return ：なし
+    '-----------------------------------------------------------------------------------------------
+    Private Sub GetFrontIeObj(ByVal n As Integer)
+        Dim ShellObj As Shell32.Shell = CreateObject("Shell.Application")
+        Dim doc As Object
+        Dim Url As String, Ttl As String, Bod As String
+
+        FrontIeDocWnP = 0
+        For ii As Integer = ShellObj.Windows.Count - 1 To 0 Step -1
+            Try
+                doc = ShellObj.Windows(ii).Document
+                Url = doc.url
+                Ttl = doc.title
+                Bod = doc.body.innerText & ""
+            Catch ex As Exception
+                'HTML文書のないウィンドウ
+                Continue For
+            End Try
+            If n > 0 Then
+                n -= 1
+            Else
+                FrontIeDocWnP = ShellObj.Windows(ii).HWND
+                FrontIeDocUrl = Url
+                FrontIeDocTtl = Ttl
+                FrontIeDocBod = Bod
+                Exit For
+            End If
+        Next
+    End Sub
+
+    '-----------------------------------------------------------------------------------------------
+    'WebBody部分のテキスト取得処理
+    '   対象IEのテキストをFrontIeDocBodに取得(テキストがなければ"")
+    '   Call   ：なし
+    '   Return ：なし
+    '-----------------------------------------------------------------------------------------------
+    Private Sub GetWebBodyText()
+        Try
+            FrontIeDocBod = IeWindoObj.Document.body.innerText & ""
+        Catch ex As Exception
+            FrontIeDocBod = ""
+        End Try
+    End Sub
+
+    '-----------------------------------------------------------------------------------------------
+    'IEで表示されたMsgBoxにEnterを送信
+    '   対象IEが更新中(MsgBoxで読み込みが止まっている)なら前面に出してEnterを送信
+    '   Call   ：なし
+    '   Return ：なし
+    '-----------------------------------------------------------------------------------------------
+    Private Sub EnterIeMsg()
+        Try
+            If IeWindoObj.Busy = True Then
+                If SetForegroundWindow(IeWindoObj.HWND) <> 0 Then
+                    SendKeys.SendWait("{ENTER}")
+                End If
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+#End Region
+
 #Region "イベント定義"
     '-----------------------------------------------------------------------------------------------
     '画面起動時
