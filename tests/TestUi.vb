@@ -34,7 +34,7 @@ Public Module TestUi
     Private Sub RunProgramOnce()
         Dim closer As New System.Windows.Forms.Timer With {.Interval = 200, .Enabled = True}
         AddHandler closer.Tick, Sub()
-                                    If Main().Visible AndAlso Not Main().tmrInit.Enabled Then
+                                    If Main().Visible AndAlso Not Main().tmrInit.Enabled AndAlso Application.OpenForms.Count = 1 Then
                                         closer.Enabled = False
                                         Main().Close()
                                     End If
@@ -71,7 +71,7 @@ Public Module TestUi
                          done.Set()
                      End Try
                  End Sub)
-        done.Wait()
+        If Not done.Wait(TimeSpan.FromSeconds(60)) Then Throw New TimeoutException("The UI thread did not finish the test.")
         If err IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(err).Throw()
     End Sub
 
@@ -125,9 +125,28 @@ Public Module TestUi
             If license IsNot Nothing Then File.WriteAllText(App & "License.dat", license & vbCrLf)
             clsEnv.Fields = New clsEnv.clsEnvF
             clsLicense.EvaWarning = False
+            clsLicense.Licensekey = ""
         End If
         Messages.Clear()
         Main().Show()
         Assert.True(Pump(Function() Not Main().tmrInit.Enabled))
+    End Sub
+
+    ''' <summary>Writes a page into the program folder and returns its file: address.</summary>
+    Public Function Page(ByVal name As String, ByVal title As String, ByVal ParamArray lines() As String) As String
+        Dim path As String = App & name & ".html"
+        File.WriteAllText(path, "<html><head><title>" & title & "</title></head><body>" & vbLf & String.Join("<br>" & vbLf, lines) & vbLf & "</body></html>")
+        Return New Uri(path).AbsoluteUri
+    End Function
+
+    ''' <summary>The stand-in browser's open windows, the last one in front.</summary>
+    Public Sub OpenWindows(ByVal ParamArray addresses() As String)
+        File.WriteAllLines(App & "IeWindows.txt", addresses)
+    End Sub
+
+    ''' <summary>Runs one manual check to its end.</summary>
+    Public Sub CheckOnce()
+        Main().btnManual.PerformClick()
+        Assert.True(Pump(Function() Not Main().tmrCheck.Enabled, 30))
     End Sub
 End Module
