@@ -299,9 +299,9 @@ Public Class frmTextDiff
         Dim funcnm As String = st.GetFrame(0).GetMethod.Name
         Try
             For i As Integer = 0 To dgvCOMP.Rows.Count - 1
-                ' A row is hidden only when the filter is on and its kind cell holds an empty
-                ' string. Or evaluates all three tests.
-                If Not chkDiffNomi.Checked Or dgvCOMP.Rows(i).Cells("clmUPD").Value Is Nothing Or dgvCOMP.Rows(i).Cells("clmUPD").Value <> "" Then
+                ' A row is hidden when the filter is on and its kind cell is empty (Nothing or
+                ' an empty string), as DspDiffList hides unchanged rows.
+                If Not chkDiffNomi.Checked Or dgvCOMP.Rows(i).Cells("clmUPD").Value <> "" Then
                     dgvCOMP.Rows(i).Visible = True
                 Else
                     dgvCOMP.Rows(i).Visible = False

@@ -32,9 +32,12 @@ Public Module TestUi
     ' clsFormInfo names its files by the entry assembly, which the test runner's AppDomain lacks:
     ' the program's own Main is run once, as a start does, and closed after its first tick.
     Private Sub RunProgramOnce()
+        ' Closed once it has been alone for two ticks, so never from inside the warning's own loop.
         Dim closer As New System.Windows.Forms.Timer With {.Interval = 200, .Enabled = True}
+        Dim quiet As Integer = 0
         AddHandler closer.Tick, Sub()
-                                    If Main().Visible AndAlso Not Main().tmrInit.Enabled AndAlso Application.OpenForms.Count = 1 Then
+                                    quiet = If(Main().Visible AndAlso Not Main().tmrInit.Enabled AndAlso Application.OpenForms.Count = 1, quiet + 1, 0)
+                                    If quiet = 2 Then
                                         closer.Enabled = False
                                         Main().Close()
                                     End If
