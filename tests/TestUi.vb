@@ -1,5 +1,6 @@
 ' Runs every test on one UI thread (default form instances are per thread), answers modal
-' dialogs from a timer and starts the program's main window in a clean program folder.
+' dialogs from a timer (message boxes with Yes) and starts the program's main window in a
+' clean program folder.
 Imports System.Collections.Concurrent
 Imports System.Reflection
 Imports System.Threading
@@ -12,7 +13,6 @@ Public Module TestUi
     Public ReadOnly Messages As New List(Of String)
     ''' <summary>Answers a modal form other than a message box; returns True when it did.</summary>
     Public Handler As Func(Of Form, Boolean)
-    Public MessageAnswer As DialogResult = DialogResult.Yes
 
     Private ReadOnly Jobs As New BlockingCollection(Of Action)
     Private Worker As Thread
@@ -70,7 +70,6 @@ Public Module TestUi
                          err = ex
                      Finally
                          Handler = Nothing
-                         MessageAnswer = DialogResult.Yes
                          done.Set()
                      End Try
                  End Sub)
@@ -83,7 +82,7 @@ Public Module TestUi
             If Not f.Visible Then Continue For
             If f.GetType().Name = "MessageBoxForm" Then
                 Messages.Add(CStr(f.GetType().GetProperty("UIAMessage", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                f.DialogResult = MessageAnswer
+                f.DialogResult = DialogResult.Yes
                 Exit For
             End If
             If Handler IsNot Nothing AndAlso Handler(f) Then Exit For
