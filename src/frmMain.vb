@@ -67,13 +67,14 @@ Public Class frmMain
     '-----------------------------------------------------------------------------------------------
     Private Sub GetFrontIeObj(ByVal n As Integer)
         Dim ShellObj As Shell32.Shell = CreateObject("Shell.Application")
-        Dim doc As Object
+        Dim win As Object, doc As Object
         Dim Url As String, Ttl As String, Bod As String
 
         FrontIeDocWnP = 0
         For ii As Integer = ShellObj.Windows.Count - 1 To 0 Step -1
             Try
-                doc = ShellObj.Windows(ii).Document
+                win = ShellObj.Windows(ii)
+                doc = win.Document
                 Url = doc.url
                 Ttl = doc.title
                 Bod = doc.body.innerText & ""
@@ -84,7 +85,7 @@ Public Class frmMain
             If n > 0 Then
                 n -= 1
             Else
-                FrontIeDocWnP = ShellObj.Windows(ii).HWND
+                FrontIeDocWnP = win.HWND
                 FrontIeDocUrl = Url
                 FrontIeDocTtl = Ttl
                 FrontIeDocBod = Bod
