@@ -22,9 +22,14 @@ Public Class SoundTests
                                Return True
                            End Function
                  Main().btnBeepFile.PerformClick()
-                 Assert.True(Pump(Function() File.ReadAllText(App & "Env/Env.xml").Contains(wav), 10))
+                 ' Read with sharing, so that the program's own write never meets the test's read.
+                 Assert.True(Pump(Function()
+                                      Using r As New StreamReader(New FileStream(App & "Env/Env.xml", FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+                                          Dim env As String = r.ReadToEnd()
+                                          Return env.Contains(wav) AndAlso env.Contains("<Beep_Fpsec>" & clsEnv.Fields.Beep_Fpsec & "</Beep_Fpsec>")
+                                      End Using
+                                  End Function, 10))
                  Assert.InRange(clsEnv.Fields.Beep_Fpsec, 1400, 2000)
-                 Assert.Contains("<Beep_Fpsec>" & clsEnv.Fields.Beep_Fpsec & "</Beep_Fpsec>", File.ReadAllText(App & "Env/Env.xml"))
              End Sub)
     End Sub
 

@@ -6,7 +6,7 @@
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
-#include <unistd.h>
+#include <time.h>
 
 /* The variable's value with its terminating zero when it fits (returns its length), else the
    size needed; 0 when it is not set. */
@@ -61,11 +61,16 @@ static long wav_length_ms(const char *path)
 int PlaySoundA(const char *name, int module, int flags)
 {
     long ms;
+    struct timespec left;
 
     (void)module;
     if (name == NULL || (ms = wav_length_ms(name)) < 0)
         return 0;
+    left.tv_sec = ms / 1000;
+    left.tv_nsec = ms % 1000 * 1000000L;
+    /* Mono's runtime signals can wake the sleep early; it sleeps on for what is left. */
     if ((flags & 1) == 0)
-        usleep((useconds_t)ms * 1000);
+        while (nanosleep(&left, &left) != 0)
+            ;
     return 1;
 }
