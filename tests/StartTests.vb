@@ -4,6 +4,7 @@ Public Class StartTests
     Public Sub StartWritesDefaultsLocksNoticesAndKeepsPosition()
         OnUi(Sub()
                  StartMain()
+                 Assert.Equal(clsMain.ProgTitle & " (Ver.1.0.0)", Main().Text)
                  Dim env As String = File.ReadAllText(App & "Env/Env.xml")
                  Assert.Contains("<Check_Sec>60</Check_Sec>", env)
                  Assert.Equal("60", Main().txtSec.Text)
