@@ -134,6 +134,8 @@ Public Class clsEnv
 
             WriteTraceLog("Deserialize Error:" & errmsg)
             WriteTraceLog("Deserialize Error:" & ex.Message)
+
+            Throw New Exception(errmsg, ex)
         End Try
 
     End Sub

@@ -29,7 +29,7 @@ Public Class clsFormInfo
         Dim SerFpath As String = Appdr & FLD_SETTINGS & "\" & FIL_SETTINGS & "_" & System.Reflection.Assembly.GetEntryAssembly.GetName.Name & "_" & FormName & ".xml"
 
         Try
-            If Not System.IO.Directory.Exists(FLD_SETTINGS) Then
+            If Not System.IO.Directory.Exists(Appdr & FLD_SETTINGS) Then
                 System.IO.Directory.CreateDirectory(Appdr & FLD_SETTINGS)
             End If
 

@@ -982,7 +982,7 @@ CONTINUE_FOR:
                 MessageBox.Show("更新チェックするWEBページ(IE)の設定をしてください。    ", ProgTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit Sub
             End If
-            If NowBody = "" And BefBody = "" Then
+            If NowBody = "" Or BefBody = "" Then
                 MessageBox.Show("WEBページが変更されていないため新旧差分表示出来ません。    ", ProgTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit Sub
             End If
