@@ -20,11 +20,11 @@ Public Class clsFormInfo
 
     Private Fields As New clsFromSizeF
 
-    Public Sub SaveFromSize(ByVal FormName As String, ByVal Left As Integer, ByVal Top As Integer, ByVal Width As Integer, ByVal Height As Integer, ByVal WindowState As FormWindowState)
-        SaveFromSize(FormName, Left, Top, Width, Height, WindowState, Nothing)
+    Public Sub SaveFormSize(ByVal FormName As String, ByVal Left As Integer, ByVal Top As Integer, ByVal Width As Integer, ByVal Height As Integer, ByVal WindowState As FormWindowState)
+        SaveFormSize(FormName, Left, Top, Width, Height, WindowState, Nothing)
     End Sub
 
-    Public Sub SaveFromSize(ByVal FormName As String, ByVal Left As Integer, ByVal Top As Integer, ByVal Width As Integer, ByVal Height As Integer, ByVal WindowState As FormWindowState, ByVal WindowInfo As String())
+    Public Sub SaveFormSize(ByVal FormName As String, ByVal Left As Integer, ByVal Top As Integer, ByVal Width As Integer, ByVal Height As Integer, ByVal WindowState As FormWindowState, ByVal WindowInfo As String())
         Dim Appdr As String = AppDomain.CurrentDomain.BaseDirectory
         Dim SerFpath As String = Appdr & FLD_SETTINGS & "\" & FIL_SETTINGS & "_" & System.Reflection.Assembly.GetEntryAssembly.GetName.Name & "_" & FormName & ".xml"
 
@@ -60,13 +60,13 @@ Public Class clsFormInfo
         End Try
     End Sub
 
-    Public Sub ReadFromSize(ByVal FormName As String, ByRef Left As Integer, ByRef Top As Integer, ByRef Width As Integer, ByRef Height As Integer, ByRef WindowState As FormWindowState)
+    Public Sub ReadFormSize(ByVal FormName As String, ByRef Left As Integer, ByRef Top As Integer, ByRef Width As Integer, ByRef Height As Integer, ByRef WindowState As FormWindowState)
         Dim WindowInfo(0) As String
         WindowInfo(0) = ""
-        ReadFromSize(FormName, Left, Top, Width, Height, WindowState, WindowInfo)
+        ReadFormSize(FormName, Left, Top, Width, Height, WindowState, WindowInfo)
     End Sub
 
-    Public Sub ReadFromSize(ByVal FormName As String, ByRef Left As Integer, ByRef Top As Integer, ByRef Width As Integer, ByRef Height As Integer, ByRef WindowState As FormWindowState, ByRef WindowInfo As String())
+    Public Sub ReadFormSize(ByVal FormName As String, ByRef Left As Integer, ByRef Top As Integer, ByRef Width As Integer, ByRef Height As Integer, ByRef WindowState As FormWindowState, ByRef WindowInfo As String())
         Dim Appdr As String = AppDomain.CurrentDomain.BaseDirectory
         Dim SerFpath As String = Appdr & FLD_SETTINGS & "\" & FIL_SETTINGS & "_" & System.Reflection.Assembly.GetEntryAssembly.GetName.Name & "_" & FormName & ".xml"
 

@@ -156,7 +156,7 @@ Public Class frmMain
             Dim clsfm As New clsFormInfo
             Dim State As System.Windows.Forms.FormWindowState
             ' Only the saved position is applied; the size and state values are read but not used.
-            clsfm.ReadFromSize(Me.Name, ii, jj, kk, ll, State)
+            clsfm.ReadFormSize(Me.Name, ii, jj, kk, ll, State)
             Me.Left = ii
             Me.Top = jj
             '画面表示
@@ -241,7 +241,7 @@ Public Class frmMain
             FmCloseFlg = True
             tmrCheck.Enabled = False
             Dim clsfm As New clsFormInfo
-            clsfm.SaveFromSize(Me.Name, Me.Left, Me.Top, Me.Width, Me.Height, Me.WindowState)
+            clsfm.SaveFormSize(Me.Name, Me.Left, Me.Top, Me.Width, Me.Height, Me.WindowState)
             WriteTraceLog(FormNm & "-----E N D-----", Nothing)
         Catch ex As Exception
             Call SystemError(FormNm & "." & ProcNm, ex)

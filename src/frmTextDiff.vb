@@ -28,9 +28,9 @@ Public Class frmTextDiff
             Dim l, t, w, h As Integer
             Dim wst As System.Windows.Forms.FormWindowState
             Dim formInfo As New clsFormInfo
-            ' This restores the size and position stored under the form name. SaveFromSize writes
+            ' This restores the size and position stored under the form name. SaveFormSize writes
             ' them back on close.
-            formInfo.ReadFromSize(Me.Name, l, t, w, h, wst)
+            formInfo.ReadFormSize(Me.Name, l, t, w, h, wst)
             Me.Left = l
             Me.Top = t
             Me.Width = w
@@ -199,7 +199,7 @@ Public Class frmTextDiff
         Try
             'フォーム位置と画面サイズの保存
             Dim formInfo As New clsFormInfo
-            formInfo.SaveFromSize(Me.Name, Me.Left, Me.Top, Me.Width, Me.Height, Me.WindowState)
+            formInfo.SaveFormSize(Me.Name, Me.Left, Me.Top, Me.Width, Me.Height, Me.WindowState)
 
             WriteTraceLog(callName & "-----E N D-----", Nothing)
 
