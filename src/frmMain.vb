@@ -37,7 +37,6 @@ Public Class frmMain
     ''' </summary>
     Dim BefTickSec As Long = 0                  '最後にチェック終了した秒
     Dim FmCloseFlg As Boolean = False           '画面終了フラグ
-    Dim cnt As Integer = 0
 
 #End Region
 
@@ -438,7 +437,7 @@ Public Class frmMain
                     ' Backdating by the interval makes the next tick run the check at once.
                     ' Example: Check_Sec 30 puts BefTickSec 30 s in the past, so sec is at most 0
                     ' on the next tick.
-                    BefTickSec = Now.AddSeconds(-1 * (clsEnv.Fields.Check_Sec - 0)).Ticks
+                    BefTickSec = Now.AddSeconds(-clsEnv.Fields.Check_Sec).Ticks
                 End If
                 tmrCheck.Enabled = True
                 Manu_Start = True
@@ -472,7 +471,6 @@ Public Class frmMain
         ProcNm = st.GetFrame(0).GetMethod().Name
 
         Dim sec As Double
-        Dim tdiff As Long
 
         Try
             ' No check runs while a notice is active; btnStop clears Notice_Sta.
@@ -480,7 +478,7 @@ Public Class frmMain
                 Exit Sub
             End If
             'チェック間隔時間まで待つ
-            sec = Val(clsEnv.Fields.Check_Sec) - (Now.Ticks - BefTickSec) / 10000000
+            sec = Val(clsEnv.Fields.Check_Sec) - (Now.Ticks - BefTickSec) / TimeSpan.TicksPerSecond
             If sec > 0 Then
                 stsLabel1.Text = "WEBページ更新チェック中...(" & Int(sec + 0.999) & ")"
                 stsProgress.Value = 0
@@ -489,7 +487,6 @@ Public Class frmMain
         Catch ex As Exception
         End Try
 
-        tdiff = Now.Ticks
         Try
             ' The timer is stopped first because DoEvents below lets further ticks run. Without
             ' this, a second check would start inside the first.
@@ -519,10 +516,10 @@ Public Class frmMain
                         If IeWindoObj.Busy = True Then
                             Web1Dwn = Now.Ticks
                         End If
-                        If ((Now.Ticks - Web1Dwn) / 10000000) >= clsEnv.Fields.WebOkOk_Sec Then
+                        If ((Now.Ticks - Web1Dwn) / TimeSpan.TicksPerSecond) >= clsEnv.Fields.WebOkOk_Sec Then
                             Exit While
                         End If
-                        If ((Now.Ticks - StaTicks) / 10000000) >= clsEnv.Fields.WebTout_Sec Then
+                        If ((Now.Ticks - StaTicks) / TimeSpan.TicksPerSecond) >= clsEnv.Fields.WebTout_Sec Then
                             Exit While
                         End If
                     End While
@@ -1355,7 +1352,7 @@ CONTINUE_FOR:
             clsEnv.Fields.Beep_Fpath = BeepFile
 
             '効果音の時間を記録
-            clsEnv.Fields.Beep_Fpsec = (ptED - ptST) / 10000 + 500
+            clsEnv.Fields.Beep_Fpsec = (ptED - ptST) / TimeSpan.TicksPerMillisecond + 500
             Call clsEnv.serialize()
 
         Catch ex As Exception
